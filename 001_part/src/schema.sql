@@ -1,0 +1,2 @@
+CREATE TABLE Parameters ([Name] TEXT, [Value] TEXT);
+CREATE TABLE UserTable (UserID INTEGER PRIMARY KEY, Email TEXT, FirstName TEXT, LastName TEXT);
