@@ -17,8 +17,10 @@ Public Class FormMain
         engine.SetConnection(My.Settings.ConnectionString)
         lstSQL.Add(engine)
         FormLogin.sSQLServer = engine.GetDescription()
-        If FormLogin.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
-            Me.Close()
-        End If
+        Using login As New FormLogin()
+            If login.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
+                Me.Close()
+            End If
+        End Using
     End Sub
 End Class

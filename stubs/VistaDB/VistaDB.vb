@@ -1,8 +1,6 @@
 ' Stand-in for VistaDB's ADO.NET provider, which no registry serves: only the members that
 ' VistaDbEngine calls. A database is an SQLite file, and SQLite does the work through
 ' Mono.Data.Sqlite, which comes with Mono.
-Imports System.Data.Common
-Imports Mono.Data.Sqlite
 
 Namespace VistaDB.Provider
 

@@ -1,0 +1,79 @@
+''' <summary>
+''' 003_PSBGui: the password dialog, the property page and the EnumDb client against the stand-in
+''' that the test command starts on ENUMDB_FOLDER.
+''' </summary>
+Public Class GuiTests
+
+    Private Shared Sub Fill(ByVal password As String, ByVal confirm As String, ByVal hint As String)
+        Find("TextBox_password").Text = password
+        Find("TextBox_ConfirmPassword").Text = confirm
+        Find("TextBox_hint").Text = hint
+    End Sub
+
+    <Fact>
+    Public Sub PasswordAdminHandsOnTheTrimmedPasswordAndHintAndCancelEmptiesThem()
+        Using dialog As New PSBGui.password_admin()
+            Run(Sub() dialog.ShowDialog(), Sub() Fill(" pass1 ", "pass1", " my hint "), Sub() Click("OK"))
+            Assert.Equal({"pass1", "my hint"}, {dialog.getPassword(), dialog.getHint()})
+            Run(Sub() dialog.ShowDialog(), Sub() Click("Cancel"))
+            Assert.Equal({"", ""}, {dialog.getPassword(), dialog.getHint()})
+            Assert.Empty(Messages)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData("", "", "", "Please fill in password.")>
+    <InlineData("pass1", " ", "", "Please confirm password.")>
+    <InlineData("pass1", "pass1", "", "Please enter a hint for the password.")>
+    <InlineData("pass1", "pass2", "hint", "The password dose not match its confirmation." & vbCrLf & "Please try again.")>
+    Public Sub PasswordAdminChecksEachFieldInTurnAndKeepsNothing(ByVal password As String, ByVal confirm As String, ByVal hint As String, ByVal message As String)
+        Using dialog As New PSBGui.password_admin()
+            Run(Sub() dialog.ShowDialog(), Sub() Fill(password, confirm, hint), Sub() Click("OK"))
+            Assert.Equal(message, Assert.Single(Messages))
+            Assert.Equal({"", ""}, {dialog.getPassword(), dialog.getHint()})
+        End Using
+    End Sub
+
+    Private Class SamplePage
+        Inherits PSBGui.PropertyPage
+    End Class
+
+    <Fact>
+    Public Sub APropertyPageIsNamedByItsOwnType()
+        Assert.Equal("PropertyPage", New PSBGui.PropertyPage().Text)
+        Assert.Equal("SamplePage", New SamplePage().Text)
+    End Sub
+
+    <Fact>
+    Public Sub TheServiceAnswersAbout()
+        Dim service As New PSBGui.EnumDb_on_Ultidev.Service()
+        Assert.Equal("EnumDb stand-in on " & Environment.MachineName, service.About())
+        Dim answered As New Threading.ManualResetEvent(False)
+        Dim result As String = Nothing
+        AddHandler service.AboutCompleted, Sub(sender, e)
+                                               result = e.Result
+                                               answered.Set()
+                                           End Sub
+        service.AboutAsync()
+        Assert.True(answered.WaitOne(10000))
+        Assert.Equal(service.About(), result)
+    End Sub
+
+    <Fact>
+    Public Sub TheServiceListsTheDatabaseFiles()
+        Dim file As String = Path.Combine(Environment.GetEnvironmentVariable("ENUMDB_FOLDER"), Guid.NewGuid().ToString() & ".vdb")
+        IO.File.WriteAllText(file, "")
+        Dim service As New PSBGui.EnumDb_on_Ultidev.Service()
+        Dim rows = service.InfomatoSQL().Tables(0).Select("Name = '" & Path.GetFileName(file) & "'")
+        Assert.Equal(Path.GetFullPath(file), Assert.Single(rows)("Path"))
+        Dim answered As New Threading.ManualResetEvent(False)
+        Dim result As DataSet = Nothing
+        AddHandler service.InfomatoSQLCompleted, Sub(sender, e)
+                                                     result = e.Result
+                                                     answered.Set()
+                                                 End Sub
+        service.InfomatoSQLAsync()
+        Assert.True(answered.WaitOne(10000))
+        Assert.Single(result.Tables(0).Select("Path = '" & Path.GetFullPath(file) & "'"))
+    End Sub
+End Class
