@@ -45,35 +45,30 @@ Public Class GuiTests
     End Sub
 
     <Fact>
-    Public Sub TheServiceAnswersAbout()
-        Dim service As New PSBGui.EnumDb_on_Ultidev.Service()
-        Assert.Equal("EnumDb stand-in on " & Environment.MachineName, service.About())
-        Dim answered As New Threading.ManualResetEvent(False)
-        Dim result As String = Nothing
-        AddHandler service.AboutCompleted, Sub(sender, e)
-                                               result = e.Result
-                                               answered.Set()
-                                           End Sub
-        service.AboutAsync()
-        Assert.True(answered.WaitOne(10000))
-        Assert.Equal(service.About(), result)
-    End Sub
-
-    <Fact>
-    Public Sub TheServiceListsTheDatabaseFiles()
+    Public Sub TheServiceAnswersAboutAndListsTheDatabaseFiles()
         Dim file As String = Path.Combine(Environment.GetEnvironmentVariable("ENUMDB_FOLDER"), Guid.NewGuid().ToString() & ".vdb")
         IO.File.WriteAllText(file, "")
         Dim service As New PSBGui.EnumDb_on_Ultidev.Service()
-        Dim rows = service.InfomatoSQL().Tables(0).Select("Name = '" & Path.GetFileName(file) & "'")
-        Assert.Equal(Path.GetFullPath(file), Assert.Single(rows)("Path"))
-        Dim answered As New Threading.ManualResetEvent(False)
-        Dim result As DataSet = Nothing
+        Dim about As String = "EnumDb stand-in on " & Environment.MachineName
+        Dim match As String = "Name = '" & Path.GetFileName(file) & "' AND Path = '" & Path.GetFullPath(file) & "'"
+        Assert.Equal(about, service.About())
+        Assert.Single(service.InfomatoSQL().Tables(0).Select(match))
+
+        Dim answered As New Threading.CountdownEvent(2)
+        Dim aboutAsync As String = Nothing
+        Dim databasesAsync As DataSet = Nothing
+        AddHandler service.AboutCompleted, Sub(sender, e)
+                                               aboutAsync = e.Result
+                                               answered.Signal()
+                                           End Sub
         AddHandler service.InfomatoSQLCompleted, Sub(sender, e)
-                                                     result = e.Result
-                                                     answered.Set()
+                                                     databasesAsync = e.Result
+                                                     answered.Signal()
                                                  End Sub
-        service.InfomatoSQLAsync()
-        Assert.True(answered.WaitOne(10000))
-        Assert.Single(result.Tables(0).Select("Path = '" & Path.GetFullPath(file) & "'"))
+        service.AboutAsync("about")
+        service.InfomatoSQLAsync("databases")
+        Assert.True(answered.Wait(10000))
+        Assert.Equal(about, aboutAsync)
+        Assert.Single(databasesAsync.Tables(0).Select(match))
     End Sub
 End Class
