@@ -37,7 +37,7 @@ Public Class EngineTests
         Assert.Equal("second", engine.GetPassword())
         Assert.Equal("new hint", engine.GetPasswordHint())
         Assert.True(engine.isAdminPasswordSet())
-        Assert.Equal(2L, Database.Scalar(file, "SELECT COUNT(*) FROM Parameters"))
+        Assert.Equal(2L, Database.Execute(file, "SELECT COUNT(*) FROM Parameters"))
         Assert.Empty(errors)
     End Sub
 

@@ -10,17 +10,10 @@ Module Database
         Return file
     End Function
 
-    Sub Execute(ByVal file As String, ByVal sql As String)
-        Using conn As New VistaDBConnection()
-            conn.ConnectionString = "Data Source=" & file
-            conn.Open()
-            Using cmd As New VistaDBCommand(sql, conn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Function Scalar(ByVal file As String, ByVal sql As String) As Object
+    ''' <summary>
+    ''' Runs every statement of the SQL and gives the first value that it selects, if any.
+    ''' </summary>
+    Function Execute(ByVal file As String, ByVal sql As String) As Object
         Using conn As New VistaDBConnection()
             conn.ConnectionString = "Data Source=" & file
             conn.Open()
