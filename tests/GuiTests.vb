@@ -13,7 +13,9 @@ Public Class GuiTests
     <Fact>
     Public Sub PasswordAdminHandsOnTheTrimmedPasswordAndHintAndCancelEmptiesThem()
         Using dialog As New PSBGui.password_admin()
-            Run(Sub() dialog.ShowDialog(), Sub() Fill(" pass1 ", "pass1", " my hint "), Sub() Click("OK"))
+            Dim result As DialogResult
+            Run(Sub() result = dialog.ShowDialog(), Sub() Fill(" pass1 ", "pass1", " my hint "), Sub() Click("OK"))
+            Assert.Equal(DialogResult.OK, result)
             Assert.Equal({"pass1", "my hint"}, {dialog.getPassword(), dialog.getHint()})
             Run(Sub() dialog.ShowDialog(), Sub() Click("Cancel"))
             Assert.Equal({"", ""}, {dialog.getPassword(), dialog.getHint()})
@@ -26,10 +28,12 @@ Public Class GuiTests
     <InlineData("pass1", " ", "", "Please confirm password.")>
     <InlineData("pass1", "pass1", "", "Please enter a hint for the password.")>
     <InlineData("pass1", "pass2", "hint", "The password dose not match its confirmation." & vbCrLf & "Please try again.")>
-    Public Sub PasswordAdminChecksEachFieldInTurnAndKeepsNothing(ByVal password As String, ByVal confirm As String, ByVal hint As String, ByVal message As String)
+    Public Sub PasswordAdminChecksEachFieldInTurnStaysOpenAndKeepsNothing(ByVal password As String, ByVal confirm As String, ByVal hint As String, ByVal message As String)
         Using dialog As New PSBGui.password_admin()
-            Run(Sub() dialog.ShowDialog(), Sub() Fill(password, confirm, hint), Sub() Click("OK"))
+            Dim result As DialogResult
+            Run(Sub() result = dialog.ShowDialog(), Sub() Fill(password, confirm, hint), Sub() Click("OK"), Sub() Click("Cancel"))
             Assert.Equal(message, Assert.Single(Messages))
+            Assert.Equal(DialogResult.Cancel, result)
             Assert.Equal({"", ""}, {dialog.getPassword(), dialog.getHint()})
         End Using
     End Sub

@@ -14,7 +14,7 @@ Module Example
         Next
 
         Dim dialog As New PSBGui.password_admin()
-        If dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso dialog.getPassword() <> "" Then
+        If dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim engine As New VistaDbEngine()
             AddHandler engine.ErrorEvent, Sub(subject, description) Console.WriteLine(subject & ": " & description)
             If engine.SetConnection(args(0)) AndAlso engine.SetPassword(PSImport.Utilities.MD5Hash2(dialog.getPassword()), dialog.getHint()) Then

@@ -68,7 +68,7 @@ Partial Class password_admin
         '
         'OK
         '
-        Me.OK.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.OK.DialogResult = System.Windows.Forms.DialogResult.None
         Me.OK.Location = New System.Drawing.Point(104, 307)
         Me.OK.Name = "OK"
         Me.OK.Size = New System.Drawing.Size(94, 23)

@@ -16,7 +16,8 @@ Public Class password_admin
 
     ''' <summary>
     ''' Checks run in this order: password, confirmation, hint, then the match. The first failure
-    ''' shows a message, focuses the field and returns without storing anything.
+    ''' shows a message, focuses the field and returns without storing anything, leaving the
+    ''' dialog open.
     ''' </summary>
     Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
         If TextBox_password.Text.Trim = String.Empty Then
@@ -47,6 +48,7 @@ Public Class password_admin
         password = TextBox_password.Text.Trim
         hint = TextBox_hint.Text.Trim
 
+        Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 
