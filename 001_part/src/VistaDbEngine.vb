@@ -104,7 +104,7 @@ Public Class VistaDbEngine
                         End If
                     Next
                     sValue = sCheck
-                    sValue = sValue.Replace("'", "''")
+                    sValue = sValue.Replace("''", "'")
                     ' Only a data source naming an existing file is kept. Otherwise the later
                     ' parts are still searched and the file stays empty.
                     If IO.File.Exists(sValue) Then
