@@ -134,7 +134,7 @@ Public Class VistaDbEngine
                 nResult = -1
             End Try
         End Using
-        Return CType(IIf(nResult > 0, True, False), Boolean)
+        Return nResult > 0
     End Function
 
     Public Function SetPassword(ByVal hash As String, ByVal hint As String) As Boolean Implements IDbEngine.SetPassword
@@ -146,9 +146,7 @@ Public Class VistaDbEngine
                 ' before the hint, so if the hint step fails the new hash stays stored while False
                 ' is returned.
                 Using cmd As New VistaDBCommand("SELECT COUNT(*) FROM Parameters WHERE [Name] = 'Hash'", conn)
-                    Dim nResult As Int64
-                    Dim sResult As String = cmd.ExecuteScalar().ToString()
-                    nResult = Convert.ToInt64(sResult)
+                    Dim nResult As Int64 = Convert.ToInt64(cmd.ExecuteScalar())
                     If nResult = 0 Then
                         Using cmd1 As New VistaDBCommand("INSERT INTO Parameters ([Name], [Value]) VALUES('Hash', @Value)", conn)
                             cmd1.Parameters.AddWithValue("@Value", hash)
@@ -162,9 +160,7 @@ Public Class VistaDbEngine
                     End If
                 End Using
                 Using cmd As New VistaDBCommand("SELECT COUNT(*) FROM Parameters WHERE [Name] = 'Hint'", conn)
-                    Dim nResult As Int64
-                    Dim sResult As String = cmd.ExecuteScalar().ToString()
-                    nResult = Convert.ToInt64(sResult)
+                    Dim nResult As Int64 = Convert.ToInt64(cmd.ExecuteScalar())
                     If nResult = 0 Then
                         Using cmd1 As New VistaDBCommand("INSERT INTO Parameters ([Name], [Value]) VALUES('Hint', @Value)", conn)
                             cmd1.Parameters.AddWithValue("@Value", hint)
@@ -275,9 +271,7 @@ Public Class VistaDbEngine
                     cmd.ExecuteNonQuery()
                 End Using
                 Using cmd As New VistaDBCommand("SELECT COUNT(*) FROM Parameters WHERE [Name] = 'Hash'", conn)
-                    Dim nResult As Int64
-                    Dim sResult As String = cmd.ExecuteScalar().ToString()
-                    nResult = Convert.ToInt64(sResult)
+                    Dim nResult As Int64 = Convert.ToInt64(cmd.ExecuteScalar())
                     If nResult > 0 Then
                         Return True
                     Else
