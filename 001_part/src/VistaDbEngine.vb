@@ -193,8 +193,7 @@ Public Class VistaDbEngine
                     ' If several rows share the name, the last non-null value wins. No row, only
                     ' null values, or an error give an empty string.
                     While dr.Read()
-                        If dr.IsDBNull(0) Then
-                        Else
+                        If Not dr.IsDBNull(0) Then
                             sHash  = dr.GetString(0)
                         End If
                     End While
@@ -230,16 +229,13 @@ Public Class VistaDbEngine
                 While dr.Read()
                     Dim u = New DbUser()
                     u.UserId = dr.GetInt64(0)
-                    If dr.IsDBNull(1) Then
-                    Else
+                    If Not dr.IsDBNull(1) Then
                          u.Email = dr.GetString(1)
                     End If
-                    If dr.IsDBNull(2) Then
-                    Else
+                    If Not dr.IsDBNull(2) Then
                          u.FirstName = dr.GetString(2)
                     End If
-                    If dr.IsDBNull(3) Then
-                    Else
+                    If Not dr.IsDBNull(3) Then
                          u.LastName = dr.GetString(3)
                     End If
                     Users.Add(u)
