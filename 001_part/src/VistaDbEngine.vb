@@ -69,8 +69,8 @@ Public Class VistaDbEngine
         sFile = ""
         sConnection  = connection
         aParts = connection.Split(sToken)
-        For Each sSomeData As  String In aParts
-            sKey = sSomeData.Trim().ToLower()
+        For Each sPart As String In aParts
+            sKey = sPart.Trim().ToLower()
             ' This is a single pass, so three or more spaces between the words still fail the
             ' match.
             sKey = sKey.Replace("  ", " ")
@@ -78,7 +78,7 @@ Public Class VistaDbEngine
                 ' aParts is already split, so switching the separator to "=" only affects the
                 ' split of this part.
                 sToken = "="
-                aSubParts = sSomeData.Split(sToken)
+                aSubParts = sPart.Split(sToken)
                 sValue = ""
                 If aSubParts.Length >= 2 Then
                     ' Rejoins everything after the first "=" so that paths containing "=" survive.
@@ -182,7 +182,7 @@ Public Class VistaDbEngine
     End Function
 
     Private Function GetPasswordPhrase(ByVal what As String) As String
-        Dim sHash As String = ""
+        Dim sPhrase As String = ""
         Using conn As New VistaDBConnection()
             conn.ConnectionString = sConnection
             Try
@@ -194,7 +194,7 @@ Public Class VistaDbEngine
                     ' null values, or an error give an empty string.
                     While dr.Read()
                         If Not dr.IsDBNull(0) Then
-                            sHash  = dr.GetString(0)
+                            sPhrase = dr.GetString(0)
                         End If
                     End While
                     dr.Close()
@@ -205,7 +205,7 @@ Public Class VistaDbEngine
             End Try
 
         End Using
-        Return sHash
+        Return sPhrase
     End Function
     Public Function GetPasswordHint() As String Implements IDbEngine.GetPasswordHint
         Return GetPasswordPhrase("Hint")
