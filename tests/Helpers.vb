@@ -28,7 +28,7 @@ End Module
 ''' Plays a dialog as a user would. A timer ticks inside the modal loops: while a message box is
 ''' open, its text goes into Messages and the box is closed; else the next step is posted to run
 ''' outside the tick, since a timer doesn't tick again while its handler runs. Forms still
-''' open long after the last step are closed, so that a broken job fails instead of hanging.
+''' open long after the last step are closed, so that a broken dialog fails instead of hanging.
 ''' </summary>
 Module Dialogs
     Public Messages As New List(Of String)
